@@ -44,8 +44,8 @@ Public Class LangPackCleanupFormTests
         Directory.CreateDirectory(Folder)
         Directory.SetCurrentDirectory(Folder)
         Answers.Enqueue("OK")
-        For Each Later_ As String In Later
-            Answers.Enqueue(Later_)
+        For Each Reply As String In Later
+            Answers.Enqueue(Reply)
         Next
         Dim Form As New LangPackCleanupForm()
         Form.Show()
