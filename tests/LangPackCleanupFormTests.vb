@@ -27,10 +27,10 @@ Public Class LangPackCleanupFormTests
     End Sub
 
     ''' <summary>
-    ''' Sets the installed packs and the display language (Nothing for no value), then opens the
-    ''' form in a new working folder; Load's popup is answered OK, then the given answers follow.
+    ''' Sets the installed packs, the display language (Nothing for no value) and a new working
+    ''' folder; Load's popup is to be answered OK, then the given answers follow.
     ''' </summary>
-    Private Function OpenForm(Installed As String, Language As String, ParamArray Later() As String) As LangPackCleanupForm
+    Private Sub Prepare(Installed As String, Language As String, Later() As String)
         File.WriteAllText(Path.Combine(State, "installed-language-packs.txt"), Installed.Replace(" ", vbLf))
         File.Delete(Path.Combine(State, "user-language-list.txt"))
         Dim Desktop As RegistryKey = Registry.CurrentUser.CreateSubKey("Control Panel\Desktop")
@@ -47,6 +47,10 @@ Public Class LangPackCleanupFormTests
         For Each Reply As String In Later
             Answers.Enqueue(Reply)
         Next
+    End Sub
+
+    Private Function OpenForm(Installed As String, Language As String, ParamArray Later() As String) As LangPackCleanupForm
+        Prepare(Installed, Language, Later)
         Dim Form As New LangPackCleanupForm()
         Form.Show()
         Return Form
@@ -81,13 +85,12 @@ Public Class LangPackCleanupFormTests
 
     <Fact>
     Sub StartOpensTheMainFormWithItsIntroductionAndIcon()
-        File.WriteAllText(Path.Combine(State, "installed-language-packs.txt"), "en-US" & vbLf)
-        Directory.SetCurrentDirectory(Path.GetTempPath())
-        Answers.Enqueue("OK")
+        Prepare("en-US de-DE", "en-US", {})
         Dim Introduction As String = Nothing, Icon As Drawing.Icon = Nothing
+        ' The window is closed once Load has shown the detected packs, not from within Load.
         AddHandler Answerer.Tick, Sub()
                                       For Each Open As Form In Application.OpenForms
-                                          If TypeOf Open Is LangPackCleanupForm AndAlso Answers.Count = 0 AndAlso Open.Visible Then
+                                          If TypeOf Open Is LangPackCleanupForm AndAlso Not Open.IsDisposed AndAlso Find(Open, "InstLpk").Text <> "(unknown)" Then
                                               Introduction = Find(Open, "RichTextBox1").Text
                                               Icon = Open.Icon
                                               Open.Close()
