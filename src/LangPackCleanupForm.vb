@@ -163,7 +163,7 @@ Public Class LangPackCleanupForm
         ' fr-FR", which becomes "03: en-US de-DE fr-FR" below. PowerShell variable names ignore
         ' case, so $Bla and $bla are one variable.
         sw.WriteLine("$Bla = "" "" + $InstalledLngTag.Count + "":"" ")
-        sw.WriteLine("for($i=0; $i -lt $InstalledLngTag.Count; $i++){ $Bla = $Bla + "" "" + $InstalledLngTag.Item($i)} ")
+        sw.WriteLine("for($i=0; $i -lt $InstalledLngTag.Count; $i++){ $Bla = $Bla + "" "" + @($InstalledLngTag)[$i]} ")
         sw.WriteLine("$bla = $bla.trim() ")
         sw.WriteLine("if ($InstalledLngTag.Count -lt 10) {$Bla  = ""0"" + $bla}")
         sw.WriteLine("$bla | Out-File '" & Replace(LANG_FILE, "'", "''") & "'")

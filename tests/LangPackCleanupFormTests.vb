@@ -140,6 +140,9 @@ Public Class LangPackCleanupFormTests
         Assert.False(Box(Form, "Thai").Enabled)
         Assert.True(Box(Form, "CleanupLangList").Visible)
         Form.Close()
+        Form = OpenForm("en-US", "en-US")
+        Assert.Equal("01: en-us", Find(Form, "InstLpk").Text)
+        Form.Close()
     End Sub
 
     <Fact>
