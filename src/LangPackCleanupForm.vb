@@ -176,8 +176,8 @@ Public Class LangPackCleanupForm
         ' The "runas" verb requests elevation, which dism /online needs, and 0 hides the window.
         ' ShellExecute returns without waiting. Single quotes in the path are doubled for the
         ' PowerShell single-quoted literal. The execution policy is set first because running a
-        ' .ps1 file depends on it, and that setting persists after this run.
-        objShellApp.Shellexecute("C:\Windows\System32\WindowsPowerShell\v1.0\powershell.exe", " -command Set-ExecutionPolicy Unrestricted -force; [Threading.Thread]::CurrentThread.CurrentUICulture = 'en-US'; & '" & Replace(PS_FILE, "'", "''") & "'", "", "runas", 0)
+        ' .ps1 file depends on it, and only for this PowerShell process, so it ends with this run.
+        objShellApp.Shellexecute("C:\Windows\System32\WindowsPowerShell\v1.0\powershell.exe", " -command Set-ExecutionPolicy Unrestricted -Scope Process -force; [Threading.Thread]::CurrentThread.CurrentUICulture = 'en-US'; & '" & Replace(PS_FILE, "'", "''") & "'", "", "runas", 0)
         objShellApp = Nothing
 
         Dim OBJ As Object = CreateObject("WScript.Shell")
@@ -377,7 +377,7 @@ Public Class LangPackCleanupForm
             sw = Nothing
 
             Dim objShellApp As Object = CreateObject("Shell.Application")
-            objShellApp.Shellexecute("C:\Windows\System32\WindowsPowerShell\v1.0\powershell.exe", " -command Set-ExecutionPolicy Unrestricted -force; [Threading.Thread]::CurrentThread.CurrentUICulture = 'en-US'; & '" & Replace(PS_FILE, "'", "''") & "'", "", "runas", 0)
+            objShellApp.Shellexecute("C:\Windows\System32\WindowsPowerShell\v1.0\powershell.exe", " -command Set-ExecutionPolicy Unrestricted -Scope Process -force; [Threading.Thread]::CurrentThread.CurrentUICulture = 'en-US'; & '" & Replace(PS_FILE, "'", "''") & "'", "", "runas", 0)
             objShellApp = Nothing
         End If
         ' Yes runs lpksetup with /f, which forces the restart. No uses /r, which suppresses it.
