@@ -182,17 +182,20 @@ Public Class LangPackCleanupForm
 
         Dim OBJ As Object = CreateObject("WScript.Shell")
         ' 65 combines the OK/Cancel buttons (1) with the information icon (64). The popup returns
-        ' 1 for OK, 2 for Cancel and -1 when the 10-second timeout passes. On a timeout neither
-        ' branch runs and reading starts at once.
+        ' 1 for OK, 2 for Cancel and -1 when the 10-second timeout passes.
         Dim RetVal As Integer = OBJ.popup("Loading, please wait...", 10, "Deploy8 Language Pack Cleanup Utility", 65)
         If RetVal = 2 Then
             ' Close does not end this handler. The file reading and checkbox setup below still
             ' run.
             Me.Close()
-        ElseIf RetVal = 1 Then
-            ' Nothing waits for the script itself. This fixed pause blocks the UI thread. If the
-            ' script has not written yet, LANG_FILE is still the empty file created above.
-            System.Threading.Thread.Sleep(6000)
+        Else
+            ' The script deletes its own file only after it has written LANG_FILE, so reading
+            ' waits for that, at most a minute in case the script never starts. This blocks the UI
+            ' thread.
+            Dim WaitUntil As Date = Now.AddMinutes(1)
+            Do While IO.File.Exists(PS_FILE) And Now < WaitUntil
+                System.Threading.Thread.Sleep(100)
+            Loop
         End If
         OBJ = Nothing
 

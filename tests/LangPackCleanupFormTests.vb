@@ -143,6 +143,17 @@ Public Class LangPackCleanupFormTests
         Form = OpenForm("en-US", "en-US")
         Assert.Equal("01: en-us", Find(Form, "InstLpk").Text)
         Form.Close()
+        ' A dism slower than the popup and its answer: the list is read once the script has written it.
+        Dim Slow As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Slow)
+        File.WriteAllText(Path.Combine(Slow, "dism.exe"), "#!/bin/sh" & vbLf & "sleep 12; PATH=${PATH#*:} exec dism.exe ""$@""" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x " & Path.Combine(Slow, "dism.exe")).WaitForExit()
+        Dim Search As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", Slow & ":" & Search)
+        Form = OpenForm("en-US de-DE", "en-US")
+        Environment.SetEnvironmentVariable("PATH", Search)
+        Assert.Equal("02: en-us de-de", Find(Form, "InstLpk").Text)
+        Form.Close()
     End Sub
 
     <Fact>
