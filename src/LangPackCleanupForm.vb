@@ -181,10 +181,10 @@ Public Class LangPackCleanupForm
         objShellApp = Nothing
 
         Dim OBJ As Object = CreateObject("WScript.Shell")
-        ' 65 combines the OK/Cancel buttons (1) with the information icon (64). The popup returns
-        ' 1 for OK, 2 for Cancel and -1 when the 10-second timeout passes.
-        Dim RetVal As Integer = OBJ.popup("Loading, please wait...", 10, "Deploy8 Language Pack Cleanup Utility", 65)
-        If RetVal = 2 Then
+        ' The popup shows OK/Cancel buttons with the information icon. It returns vbOK, vbCancel,
+        ' or -1 when the 10-second timeout passes.
+        Dim RetVal As Integer = OBJ.popup("Loading, please wait...", 10, "Deploy8 Language Pack Cleanup Utility", vbOKCancel + vbInformation)
+        If RetVal = vbCancel Then
             ' Close does not end this handler. The file reading and checkbox setup below still
             ' run.
             Me.Close()
@@ -363,13 +363,12 @@ Public Class LangPackCleanupForm
             MsgBox(SelectedLanguages)
             MsgBox(PSsetLangList)
         End If
-        ' MsgBox returns 6 for Yes, 7 for No and 2 for Cancel. Cancel skips both the list script
-        ' and lpksetup.
+        ' Cancel skips both the list script and lpksetup.
         Dim PromptVal As Integer = MsgBox("Selected Language pack will be removed. Press <Cancel> to abort removal. " & vbCrLf & "A reboot is required in order to activate the new language settings." & vbCrLf & "Do you want the system to reboot automatically after processing (Y/N)?", vbYesNoCancel + vbExclamation, "Deploy8 Language Pack Cleanup Utility")
 
         ' The list script is written only when the uninstall goes ahead and the cleanup box is
         ' checked. It is started without waiting, so it runs alongside lpksetup.
-        If (PromptVal = 6 Or PromptVal = 7) And CleanupLangList.CheckState = CheckState.Checked Then
+        If (PromptVal = vbYes Or PromptVal = vbNo) And CleanupLangList.CheckState = CheckState.Checked Then
             Dim sw As New System.IO.StreamWriter(PS_FILE)
             sw.WriteLine(PSsetLangList)
             sw.WriteLine("Set-WinUserLanguageList $L -Force")
@@ -385,11 +384,11 @@ Public Class LangPackCleanupForm
         End If
         ' Yes runs lpksetup with /f, which forces the restart. No uses /r, which suppresses it.
         ' Run returns without waiting for lpksetup.
-        If PromptVal = 6 Then
+        If PromptVal = vbYes Then
             Dim WshShell As Object = CreateObject("Wscript.Shell")
             WshShell.run("lpksetup.exe /f " & SelectedLanguages)
             WshShell = Nothing
-        ElseIf PromptVal = 7 Then
+        ElseIf PromptVal = vbNo Then
             Dim WshShell As Object = CreateObject("Wscript.Shell")
             WshShell.run("lpksetup.exe /r " & SelectedLanguages)
             WshShell = Nothing
