@@ -180,10 +180,10 @@ Public Class LangPackCleanupForm
         objShellApp.Shellexecute("C:\Windows\System32\WindowsPowerShell\v1.0\powershell.exe", " -command Set-ExecutionPolicy Unrestricted -Scope Process -force; [Threading.Thread]::CurrentThread.CurrentUICulture = 'en-US'; & '" & Replace(PS_FILE, "'", "''") & "'", "", "runas", 0)
         objShellApp = Nothing
 
-        Dim OBJ As Object = CreateObject("WScript.Shell")
+        Dim WshShell As Object = CreateObject("WScript.Shell")
         ' The popup shows OK/Cancel buttons with the information icon. It returns vbOK, vbCancel,
         ' or -1 when the 10-second timeout passes.
-        Dim RetVal As Integer = OBJ.popup("Loading, please wait...", 10, "Deploy8 Language Pack Cleanup Utility", vbOKCancel + vbInformation)
+        Dim RetVal As Integer = WshShell.popup("Loading, please wait...", 10, "Deploy8 Language Pack Cleanup Utility", vbOKCancel + vbInformation)
         If RetVal = vbCancel Then
             ' Close does not end this handler. The file reading and checkbox setup below still
             ' run.
@@ -197,7 +197,7 @@ Public Class LangPackCleanupForm
                 System.Threading.Thread.Sleep(100)
             Loop
         End If
-        OBJ = Nothing
+        WshShell = Nothing
 
         If IO.File.Exists(LANG_FILE) Then
             Dim _StreamReader As New IO.StreamReader(LANG_FILE)
