@@ -160,13 +160,12 @@ Public Class LangPackCleanupForm
         ' file and InstalledLanguages stays empty.
         sw.WriteLine("If ($InstalledLngTag -eq $null) {Remove-item '" & Replace(LANG_FILE, "'", "''") & "' ; Remove-Item $MyInvocation.MyCommand.Definition; exit} ")
         ' Builds "count: tag tag ...". For three tags the trimmed result is "3: en-US de-DE
-        ' fr-FR", which becomes "03: en-US de-DE fr-FR" below. PowerShell variable names ignore
-        ' case, so $Bla and $bla are one variable.
-        sw.WriteLine("$Bla = "" "" + $InstalledLngTag.Count + "":"" ")
-        sw.WriteLine("for($i=0; $i -lt $InstalledLngTag.Count; $i++){ $Bla = $Bla + "" "" + @($InstalledLngTag)[$i]} ")
-        sw.WriteLine("$bla = $bla.trim() ")
-        sw.WriteLine("if ($InstalledLngTag.Count -lt 10) {$Bla  = ""0"" + $bla}")
-        sw.WriteLine("$bla | Out-File '" & Replace(LANG_FILE, "'", "''") & "'")
+        ' fr-FR", which becomes "03: en-US de-DE fr-FR" below.
+        sw.WriteLine("$TagList = "" "" + $InstalledLngTag.Count + "":"" ")
+        sw.WriteLine("for($i=0; $i -lt $InstalledLngTag.Count; $i++){ $TagList = $TagList + "" "" + @($InstalledLngTag)[$i]} ")
+        sw.WriteLine("$TagList = $TagList.trim() ")
+        sw.WriteLine("if ($InstalledLngTag.Count -lt 10) {$TagList = ""0"" + $TagList}")
+        sw.WriteLine("$TagList | Out-File '" & Replace(LANG_FILE, "'", "''") & "'")
         ' The pause comes before the script deletes its own file.
         sw.WriteLine("Start-Sleep 3")
         sw.WriteLine("Remove-Item $MyInvocation.MyCommand.Definition")
