@@ -308,7 +308,6 @@ Public Class LangPackCleanupForm
                 PSsetLangList = PSsetLangList & "; $L.Add(""" & Thai.Tag & """)"
             End If
         End If
-        PSsetLangList = PSsetLangList & ""
     End Sub
 
     Private Sub Remove_Clicked(sender As Object, e As EventArgs) Handles Remove.Click
